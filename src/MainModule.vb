@@ -1,0 +1,297 @@
+Imports DxLibDLL
+Imports DxLibDLL.DX
+
+''' <summary>
+''' Each pass of the loop in Main is one frame: clear, run the scene chosen by Func, flip, wait.
+''' </summary>
+Module MainModule
+
+    Public Const FADE_CLEAR = 1
+    Public Const FADE_GAMEOVER = 2
+
+    'MainModuleのみで使え
+    Private vFade As Integer
+    Private vFadeMode As Integer
+    Private vSceneCnt As Integer
+
+    '処理関連
+    Private oFPS As FPSControl.FPSCtrl
+
+    ''' <summary>
+    ''' Runs until Func reaches 600, the window closes, or Escape is pressed.
+    ''' </summary>
+    Public Sub Main()
+        ' Drawing goes to the DxLib window set up in DxInit, not this form.
+        Form1.Hide()
+        DxInit()
+
+
+        ' Scene 0 loads assets and sets the high score only once per run.
+        Func = 0
+        oFPS = New FPSControl.FPSCtrl(60, 60)
+
+        '繰り返し処理になっている
+        Do
+            oFPS.Update()
+            ' Every scene redraws everything each frame.
+            ClearDrawScreen()
+            ' Scenes 0, 150 and 200 each last one frame and then hand on to the next scene.
+            Select Case Func
+                Case 0
+                    ImageLoad()
+                    Init()
+                    Func = 100
+                Case 100
+                    Title()
+                Case 150
+                    GameInit()
+                    Func = 200
+                Case 200
+                    PlayInit()
+                    Func = 300
+                Case 300
+                    GameMain()
+                Case 450
+                    AllClear()
+                Case 400
+                    Clear()
+                Case 500
+                    GameOver()
+                Case 600
+                    Exit Do
+            End Select
+
+            If oConfig.showFPS Then
+                mDrawString(590, 440, Format(oFPS.FPS, "00.0"), mGetColor(255, 255, 255))
+            End If
+
+            ScreenFlip()
+            oFPS.Wait()
+
+        Loop Until CheckQuit() = 1
+
+        DxLib_End()
+        End
+    End Sub
+
+
+    Public Sub DxInit()
+        ' DxLib needs the window mode chosen before DxLib_Init.
+        ChangeWindowMode(WindowMode)     'ウィンドウモードに設定
+
+        DxLib_Init()    'ＤＸライブラリの初期化処理
+
+        SetWindowText(sTitle)
+
+        ' Drawing goes to the back buffer, and ScreenFlip shows it.
+        SetDrawScreen(DX_SCREEN_BACK)
+    End Sub
+
+    Public Sub ImageLoad()
+        SoundModule.loadSound()
+        loadBackGraph()
+        TitleGameOverModule.LoadSceneGraph()
+
+        FighterModule.loadFighterGraph()
+        ShotModule.loadShotGraph()
+        EnemyModule.loadEnemyGraph()
+        BalletModule.loadBalletGraph()
+        ExplodeModule.LoadVanishGraph()
+    End Sub
+
+    Public Sub Init()
+        ' Set only at startup, so the high score survives between games.
+        vHiScore = 10000
+    End Sub
+
+    Public Sub Title()
+        Dim hhTitle As Integer
+        hhTitle = TitleGameOverModule.GetTitleHnd()
+        mDrawGraph(0, SCREEN_Y, hhTitle, DFALSE)
+
+        InfoModule.DrawScore()
+
+        If Stick().Start = 1 Then
+            Func = 150
+        End If
+        ' ShowDialog is modal, so the game loop stops while the settings form is open.
+        If CheckHitKey(KEY_INPUT_RETURN) = DX.TRUE Then
+            frmConfig.ShowDialog()
+        End If
+    End Sub
+
+    Public Sub GameInit()
+        vStage = 0
+        vDiff = 0
+        vScore = 0
+        ' The first extra life comes at 3000, then every 5000 more: 8000, 13000 and so on.
+        vExtend = 3000
+
+        ' The fighter is made once per game, so its state carries across stages.
+        FighterCreate()
+    End Sub
+
+    Public Sub PlayInit()
+        vGameTime = 0
+        vStageX = BG_WIDTH
+
+        ShotModule.ShotClear()
+
+        PoperModule.PoperClear()
+        EnemyModule.EnemyClear()
+        BalletModule.BalletClear()
+        ExplodeModule.VanishClear()
+
+        SoundModule.Sound_StopBGM(BGM_BOSS)
+        ' vStage + 1 selects the BGM_STAGE id.
+        SoundModule.Sound_PlayBGM(vStage + 1)
+    End Sub
+
+    Public Sub GameMain()
+        ' After SetFade, brightness falls by one step each frame from 255. That is 255 frames,
+        ' about 4.25 s, while play keeps running.
+        If vFade > 0 Then
+            Fade(vFade)
+            vFade -= 1
+            If vFade <= 0 Then
+                SetSceneTimer()
+                ' Brightness must return to full, or the next screen would draw dark.
+                Fade(255)
+                If vFadeMode = FADE_CLEAR Then
+                    SoundModule.Sound_StopBGM(BGM_BOSS)
+                    Func = 400
+                ElseIf vFadeMode = FADE_GAMEOVER Then
+                    SoundModule.Sound_StopBGM(vStage + 1)
+                    SoundModule.Sound_StopBGM(BGM_BOSS)
+                    SoundModule.Sound_PlayBGM(BGM_GAMEOVER)
+                    Func = 500
+                End If
+            End If
+        End If
+
+        InfoModule.DrawHP()
+        InfoModule.DrawScore()
+
+        background_Draw()
+
+        FighterModule.FighterMain()
+        ShotModule.ShotMain()
+        PoperModule.PoperMain()
+        EnemyModule.EnemyMain()
+        BalletModule.BalletMain()
+        ExplodeModule.DrawExplode()
+
+        ' Runs after every object has moved this frame.
+        HitCheckModule.HitCheckMain()
+
+        ' Wraps so the counter can never overflow.
+        vGameTime = (vGameTime + 1) Mod 999999
+    End Sub
+
+    Public Sub Clear()
+        vStage = vStage + 1
+        vDiff = vDiff + 1
+        ' Capped at 99, though PoperCreate reads only up to level 5.
+        If vDiff > 99 Then vDiff = 99
+
+        ' Stages are 0 to 4, so reaching 5 means all five are done. 480 frames is 8 s.
+        If vStage = 5 Then
+            SetSceneTimer(480)
+            SoundModule.Sound_PlayBGM(BGM_ALLCLEAR)
+            Func = 450
+            Return
+        End If
+
+        Func = 200
+    End Sub
+
+    Public Sub AllClear()
+        Dim hhClear As Integer
+        hhClear = TitleGameOverModule.GetAllClearHnd()
+        mDrawGraph(0, SCREEN_Y, hhClear, DFALSE)
+        vSceneCnt -= 1
+        If vSceneCnt <= 0 Then
+            ' Play goes on from stage 1, keeping the score and the raised vDiff.
+            vStage = 0
+            SoundModule.Sound_StopBGM(BGM_ALLCLEAR)
+            Func = 200
+        End If
+    End Sub
+
+    Public Sub GameOver()
+        Dim hhGameover As Integer
+        hhGameover = TitleGameOverModule.GetGameOverHnd()
+        mDrawGraph(0, SCREEN_Y, hhGameover, DFALSE)
+        vSceneCnt -= 1
+        If vSceneCnt <= 0 Then
+            SoundModule.Sound_StopBGM(BGM_GAMEOVER)
+            Func = 100
+        End If
+    End Sub
+
+    Public Function CheckQuit() As Integer
+        ' Or evaluates both sides, so ProcessMessage runs every frame even when Escape is held.
+        If ProcessMessage() = -1 Or CheckHitKey(KEY_INPUT_ESCAPE) = 1 Then
+            Return DX.TRUE
+        End If
+        Return DX.FALSE
+    End Function
+
+
+    ''' <summary>
+    ''' pMode picks the scene reached when the fade ends: FADE_CLEAR goes to Clear, FADE_GAMEOVER to
+    ''' GameOver.
+    ''' </summary>
+    Public Sub SetFade(pMode As Integer)
+        vFadeMode = pMode
+        vFade = 255
+    End Sub
+    Public Sub Fade(pFade As Integer)
+        Dim c = pFade
+        SetDrawBright(c, c, c)
+    End Sub
+
+    ''' <summary>
+    ''' 180 frames is 3 s at 60 fps.
+    ''' </summary>
+    Public Sub SetSceneTimer(Optional pTime As Integer = 180)
+        vSceneCnt = pTime
+    End Sub
+
+    Public Sub loadBackGraph()
+        hndBack(0) = mLoadGraph("m\back_s1.png")
+        hndBack(1) = mLoadGraph("m\back_s1.png")
+        hndBack(2) = mLoadGraph("m\back_s3.png")
+        hndBack(3) = mLoadGraph("m\back_s4.png")
+        hndBack(4) = mLoadGraph("m\back_s5.png")
+    End Sub
+
+    Public Sub background_Draw()
+        Dim sx As Integer
+        ' Two copies 1920 apart hide the seam. For example, vStageX 100 draws them at x -1820 and
+        ' 100.
+        sx = vStageX Mod BG_WIDTH
+        '背景画像表示
+        mDrawGraph(sx + 0 - 1920, SCREEN_Y, hndBack(vStage), DFALSE)
+        mDrawGraph(sx + 0, SCREEN_Y, hndBack(vStage), DFALSE)
+
+        vStageX -= 1
+        ' Scrolls one pixel per frame, so one full cycle takes 1920 frames.
+        If vStageX <= 0 Then vStageX = BG_WIDTH
+    End Sub
+
+    Public Sub ScoreGain(pSc As Integer)
+        vScore += pSc
+
+        ' Grants at most one life per call. A gain that crosses two thresholds earns the second on
+        ' the next call.
+        If vScore >= vExtend Then
+            oFighter.Recover()
+            vExtend += 5000
+        End If
+
+        If vScore > vHiScore Then vHiScore = vScore
+    End Sub
+
+
+End Module
