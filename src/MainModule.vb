@@ -33,6 +33,7 @@ Module MainModule
         '繰り返し処理になっている
         Do
             oFPS.Update()
+            ReadStick()
             ' Every scene redraws everything each frame.
             ClearDrawScreen()
             ' Scenes 0, 150 and 200 each last one frame and then hand on to the next scene.

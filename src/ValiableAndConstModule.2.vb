@@ -1,4 +1,4 @@
-Module ValiableAndConstModule
+Partial Module ValiableAndConstModule
 
     Public WindowMode As Integer
     Public sTitle As String
