@@ -22,7 +22,7 @@ Namespace Global.DxLibDLL
         Public Const PAD_INPUT_10 = &H2000
 
         ''' <summary>
-        ''' The keys held down in the game window, kept by its key events.
+        ''' The keys held down, kept by KeyFilter.
         ''' </summary>
         Public ReadOnly HeldKeys As New HashSet(Of Keys)
         ''' <summary>
@@ -56,19 +56,33 @@ Namespace Global.DxLibDLL
         Public Function DxLib_Init() As Integer
             fBuf = New Bitmap(640, 480)
             fGr = Graphics.FromImage(fBuf)
-            fWin = New Form With {.ClientSize = New Size(640, 480), .KeyPreview = True}
+            fWin = New Form With {.ClientSize = New Size(640, 480)}
             If fFullScreen Then
                 fWin.FormBorderStyle = FormBorderStyle.None
                 fWin.StartPosition = FormStartPosition.Manual
                 fWin.Bounds = Screen.PrimaryScreen.Bounds
             End If
-            AddHandler fWin.KeyDown, Sub(s, e) HeldKeys.Add(e.KeyCode)
-            AddHandler fWin.KeyUp, Sub(s, e) HeldKeys.Remove(e.KeyCode)
             AddHandler fWin.Deactivate, Sub(s, e) HeldKeys.Clear()
+            Application.AddMessageFilter(New KeyFilter())
             HeldKeys.Clear()
             fWin.Show()
             Return 0
         End Function
+
+        ''' <summary>
+        ''' Keeps HeldKeys from the key messages of all the program's windows, as the keyboard's state
+        ''' is the same whichever of them has the focus.
+        ''' </summary>
+        Private Class KeyFilter
+            Implements IMessageFilter
+            Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+                Const WM_KEYDOWN = &H100
+                Const WM_KEYUP = &H101
+                If m.Msg = WM_KEYDOWN Then HeldKeys.Add(m.WParam.ToInt32())
+                If m.Msg = WM_KEYUP Then HeldKeys.Remove(m.WParam.ToInt32())
+                Return False
+            End Function
+        End Class
 
         Public Function DxLib_End() As Integer
             fWin.Dispose()
@@ -108,7 +122,10 @@ Namespace Global.DxLibDLL
         Public Function SetDrawBright(RedBright As Integer, GreenBright As Integer, BlueBright As Integer) As Integer
             fBrightRGB = {RedBright / 255.0F, GreenBright / 255.0F, BlueBright / 255.0F}
             fBright = New ImageAttributes()
-            fBright.SetColorMatrix(New ColorMatrix With {.Matrix00 = fBrightRGB(0), .Matrix11 = fBrightRGB(1), .Matrix22 = fBrightRGB(2)})
+            ' At full brightness images are drawn without a colour matrix, which is faster.
+            If RedBright + GreenBright + BlueBright < 765 Then
+                fBright.SetColorMatrix(New ColorMatrix With {.Matrix00 = fBrightRGB(0), .Matrix11 = fBrightRGB(1), .Matrix22 = fBrightRGB(2)})
+            End If
             Return 0
         End Function
 

@@ -38,11 +38,12 @@ Public Class WindowTests
     End Function
 
     ''' <summary>
-    ''' Clicks the start-up dialog's button with this text; on the title screen presses Space, then
-    ''' Esc. Returns the game window's size, whether the FPS readout showed at (590, 440) of its
-    ''' 640x480 screen, and whether the screen at (200, 100) went from the title to play.
+    ''' Clicks the start-up dialog's button with this text; on the title screen presses Enter and
+    ''' cancels the config dialog, presses Space, then Esc. Returns the game window's size, whether
+    ''' the FPS readout showed at (590, 440) of its 640x480 screen, whether the screen at (200, 100)
+    ''' went from the title to play, and whether the config dialog stayed closed.
     ''' </summary>
-    Private Shared Function PlayAndQuit(pButton As String) As (Size, Boolean, Boolean)
+    Private Shared Function PlayAndQuit(pButton As String) As (Size, Boolean, Boolean, Boolean)
         ' Only the game's own windows count, not those that this process has shown.
         Dim sOld = Windows()
         Using oGame = Process.Start("mono", "Sinryo.exe")
@@ -55,6 +56,9 @@ Public Class WindowTests
                 Dim dX = oWindow.Width / 640
                 Dim dY = oWindow.Height / 480
                 Dim oTitle = Capture(oWindow)
+                Xdotool("keydown Return sleep 0.2 keyup Return")
+                Xdotool("mousemove --window " & WaitWindow("キャンセル", sOld) & " 5 5 click 1 sleep 1")
+                Dim bConfigClosed = Not Windows().Except(sOld).Any(Function(w) Xdotool("getwindowname " & w) = "コンフィグ")
                 Xdotool("keydown space sleep 0.2 keyup space sleep 0.5")
                 Dim oPlay = Capture(oWindow)
                 Xdotool("keydown Escape sleep 0.2 keyup Escape")
@@ -62,7 +66,7 @@ Public Class WindowTests
 
                 Dim bFPS = (From x In Enumerable.Range(590 * dX, 40 * dX), y In Enumerable.Range(440 * dY, 16 * dY)
                             Select oTitle.GetPixel(x, y).GetBrightness()).Max() > 0.8
-                Return (oWindow.Size, bFPS, oTitle.GetPixel(200 * dX, 100 * dY) <> oPlay.GetPixel(200 * dX, 100 * dY))
+                Return (oWindow.Size, bFPS, oTitle.GetPixel(200 * dX, 100 * dY) <> oPlay.GetPixel(200 * dX, 100 * dY), bConfigClosed)
             Finally
                 If Not oGame.HasExited Then oGame.Kill()
             End Try
@@ -70,12 +74,10 @@ Public Class WindowTests
     End Function
 
     <Fact>
-    Public Sub WindowOrFullScreenShowsTitleAndFpsAsSetStartPlaysEscQuits()
-        File.Delete("SINRYO.INI")
-        Assert.Equal((New Size(640, 480), True, True), PlayAndQuit("ウィンドウ"))
-
+    Public Sub WindowOrFullScreenShowsTitleFpsAsSetEnterConfigStartPlaysEscQuits()
         File.WriteAllText("SINRYO.INI", "[CONFIG]" & vbLf & "ShowFPS=0" & vbLf & "SHOTBTN=0" & vbLf & "MISSILEBTN=1" & vbLf)
-        Assert.Equal((Screen.PrimaryScreen.Bounds.Size, False, True), PlayAndQuit("フルスクリーン"))
+        Assert.Equal((Screen.PrimaryScreen.Bounds.Size, False, True, True), PlayAndQuit("フルスクリーン"))
         File.Delete("SINRYO.INI")
+        Assert.Equal((New Size(640, 480), True, True, True), PlayAndQuit("ウィンドウ"))
     End Sub
 End Class
