@@ -78,7 +78,8 @@ Module ExplodeModule
     End Sub
 
     ''' <summary>
-    ''' Advances and draws every explosion. Once the fighter's is over the game is lost.
+    ''' Advances and draws every explosion. Once the fighter's is over the game is lost, and once
+    ''' the boss's is over the stage is cleared.
     ''' </summary>
     Public Sub DrawExplode()
         Dim i As Integer
@@ -91,6 +92,7 @@ Module ExplodeModule
         End If
         If oBossVanish IsNot Nothing Then
             oBossVanish = Advance(oBossVanish)
+            If oBossVanish Is Nothing Then SetFade(FADE_CLEAR)
         End If
     End Sub
 
