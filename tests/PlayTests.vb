@@ -60,6 +60,22 @@ Public Class PlayTests
     End Sub
 
     <Fact>
+    Public Sub FullEnemyPoolMakesNoEnemyAndWaveRetriesLater()
+        For i = 0 To ENEMIES_MAX - 1
+            EnemyCreate(300, 200, 0, 0)
+        Next
+        Assert.Equal(-1, EnemyID())
+        EnemyCreate(300, 200, 0, 0)
+        Dim oWave As New ZakoPoper(300, 200, 0, 0, pPops:=1)
+        oWave.Pop()
+        Assert.False(oWave.endPop)
+        EnemyErase(7)
+        oWave.Pop()
+        Assert.True(oWave.endPop)
+        Assert.Equal(ENEMIES_MAX, Alive(oEnemy).Length)
+    End Sub
+
+    <Fact>
     Public Sub ScoreAt3000AndEvery5000AfterGivesOneHpBackUpToMax()
         oFighter.Damage()
         Dim iHPs As New List(Of Integer)
