@@ -1,7 +1,7 @@
 ' Stand-in for DxLibDLL, the DX Library's .NET wrapper: a Windows-only renderer and input device.
 ' It draws with System.Drawing onto a back buffer that ScreenFlip shows in a WinForms window,
-' reads that window's keys as the keyboard and the pad, and only keeps each sound's playing state,
-' as there is no audio device. Only the members that the game calls are here.
+' reads the keys pressed in the program's windows as the keyboard and the pad, and only keeps each
+' sound's playing state, as there is no audio device. Only the members that the game calls are here.
 Imports System.Drawing.Imaging
 
 Namespace Global.DxLibDLL
