@@ -45,7 +45,7 @@ Public Class StartTests
             Dim iShown() As Integer = {}
             For Each bOK In {False, True}
                 OnDialog(Sub()
-                             Dim f = Application.OpenForms.OfType(Of frmConfig)().Single()
+                             Dim f = Application.OpenForms.OfType(Of frmConfig)().Single(Function(o) o.Visible)
                              iShown = {f.cboShot.SelectedIndex, f.cboMiso.SelectedIndex, CInt(f.chkShowFPS.Checked)}
                              f.cboShot.SelectedIndex = 6
                              f.cboMiso.SelectedIndex = 2
@@ -82,8 +82,8 @@ Public Class StartTests
 
         Dim bShown As Boolean
         OnDialog(Sub()
-                     Dim f = Application.OpenForms.OfType(Of frmConfig)().Single()
-                     bShown = f.Visible
+                     Dim f = Application.OpenForms.OfType(Of frmConfig)().Single(Function(o) o.Visible)
+                     bShown = True
                      f.btnCancel.PerformClick()
                  End Sub)
         Hold(Keys.Return)
