@@ -261,7 +261,7 @@ Module MainModule
 
     Public Sub loadBackGraph()
         hndBack(0) = mLoadGraph("m\back_s1.png")
-        hndBack(1) = mLoadGraph("m\back_s1.png")
+        hndBack(1) = mLoadGraph("m\back_s2.png")
         hndBack(2) = mLoadGraph("m\back_s3.png")
         hndBack(3) = mLoadGraph("m\back_s4.png")
         hndBack(4) = mLoadGraph("m\back_s5.png")

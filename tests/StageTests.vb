@@ -39,6 +39,11 @@ Public Class StageTests
         Assert.True(Playing(BGM_STAGE2))
         Assert.False(Playing(BGM_BOSS))
         Assert.Same(oSame, oFighter)
+        GameMain()
+        Dim oScreen As Drawing.Bitmap = GetType(DX).GetField("fBuf", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Using oArt As New Drawing.Bitmap("m/back_s2.png")
+            Assert.Equal(oArt.GetPixel(0, 0).ToArgb(), oScreen.GetPixel(320, SCREEN_Y + 8).ToArgb())
+        End Using
     End Sub
 
     <Fact>
