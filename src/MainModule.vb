@@ -287,7 +287,7 @@ Module MainModule
         ' Grants at most one life per call. A gain that crosses two thresholds earns the second on
         ' the next call.
         If vScore >= vExtend Then
-            oFighter.Recover()
+            If FighterExists() Then oFighter.Recover()
             vExtend += 5000
         End If
 

@@ -113,6 +113,12 @@ Public Class PlayTests
         Next
         Assert.False(FighterExists())
         Assert.NotNull(oSelfVanish)
+        ' A shot still flying may reach the extra-life score after the fighter is gone.
+        vScore = 2900
+        EnemyCreate(400, 200, 0, 0)
+        oShot(0) = New Shot(400, 200, 0)
+        HitCheckMain()
+        Assert.Equal(3000L, vScore)
 
         Hold()
         RunScene(AddressOf GameMain, FUNC_MAIN)
