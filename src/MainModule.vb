@@ -18,7 +18,7 @@ Module MainModule
     Private oFPS As FPSControl.FPSCtrl
 
     ''' <summary>
-    ''' Runs until Func reaches 600, the window closes, or Escape is pressed.
+    ''' Runs until Func reaches FUNC_QUIT, the window closes, or Escape is pressed.
     ''' </summary>
     Public Sub Main()
         ' Drawing goes to the DxLib window set up in DxInit, not this form.
@@ -26,8 +26,8 @@ Module MainModule
         DxInit()
 
 
-        ' Scene 0 loads assets and sets the high score only once per run.
-        Func = 0
+        ' FUNC_INIT loads assets and sets the high score only once per run.
+        Func = FUNC_INIT
         oFPS = New FPSControl.FPSCtrl(60, 60)
 
         '繰り返し処理になっている
@@ -36,29 +36,29 @@ Module MainModule
             ReadStick()
             ' Every scene redraws everything each frame.
             ClearDrawScreen()
-            ' Scenes 0, 150 and 200 each last one frame and then hand on to the next scene.
+            ' FUNC_INIT, FUNC_GAMEINIT and FUNC_PLAYINIT each last one frame and then hand on to the next scene.
             Select Case Func
-                Case 0
+                Case FUNC_INIT
                     ImageLoad()
                     Init()
-                    Func = 100
-                Case 100
+                    Func = FUNC_TITLE
+                Case FUNC_TITLE
                     Title()
-                Case 150
+                Case FUNC_GAMEINIT
                     GameInit()
-                    Func = 200
-                Case 200
+                    Func = FUNC_PLAYINIT
+                Case FUNC_PLAYINIT
                     PlayInit()
-                    Func = 300
-                Case 300
+                    Func = FUNC_MAIN
+                Case FUNC_MAIN
                     GameMain()
-                Case 450
+                Case FUNC_ALLCLEAR
                     AllClear()
-                Case 400
+                Case FUNC_CLEAR
                     Clear()
-                Case 500
+                Case FUNC_GAMEOVER
                     GameOver()
-                Case 600
+                Case FUNC_QUIT
                     Exit Do
             End Select
 
@@ -113,7 +113,7 @@ Module MainModule
         InfoModule.DrawScore()
 
         If Stick().Start = 1 Then
-            Func = 150
+            Func = FUNC_GAMEINIT
         End If
         ' ShowDialog is modal, so the game loop stops while the settings form is open.
         If CheckHitKey(KEY_INPUT_RETURN) = DX.TRUE Then
@@ -160,12 +160,12 @@ Module MainModule
                 Fade(255)
                 If vFadeMode = FADE_CLEAR Then
                     SoundModule.Sound_StopBGM(BGM_BOSS)
-                    Func = 400
+                    Func = FUNC_CLEAR
                 ElseIf vFadeMode = FADE_GAMEOVER Then
                     SoundModule.Sound_StopBGM(vStage + 1)
                     SoundModule.Sound_StopBGM(BGM_BOSS)
                     SoundModule.Sound_PlayBGM(BGM_GAMEOVER)
-                    Func = 500
+                    Func = FUNC_GAMEOVER
                 End If
             End If
         End If
@@ -199,11 +199,11 @@ Module MainModule
         If vStage = 5 Then
             SetSceneTimer(480)
             SoundModule.Sound_PlayBGM(BGM_ALLCLEAR)
-            Func = 450
+            Func = FUNC_ALLCLEAR
             Return
         End If
 
-        Func = 200
+        Func = FUNC_PLAYINIT
     End Sub
 
     Public Sub AllClear()
@@ -215,7 +215,7 @@ Module MainModule
             ' Play goes on from stage 1, keeping the score and the raised vDiff.
             vStage = 0
             SoundModule.Sound_StopBGM(BGM_ALLCLEAR)
-            Func = 200
+            Func = FUNC_PLAYINIT
         End If
     End Sub
 
@@ -226,7 +226,7 @@ Module MainModule
         vSceneCnt -= 1
         If vSceneCnt <= 0 Then
             SoundModule.Sound_StopBGM(BGM_GAMEOVER)
-            Func = 100
+            Func = FUNC_TITLE
         End If
     End Sub
 

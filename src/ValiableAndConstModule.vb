@@ -15,9 +15,6 @@ Partial Module ValiableAndConstModule
 
     '_main_funcの定数
     Public Const FUNC_INIT = 0
-    ''' <summary>
-    ''' Main's Select Case uses these same numbers as literals, so the two must be changed together.
-    ''' </summary>
     Public Const FUNC_TITLE = 100
     Public Const FUNC_GAMEINIT = 150
     Public Const FUNC_PLAYINIT = 200
