@@ -41,13 +41,13 @@ Module FighterModule
         ' Callers must check FighterExists first, because oFighter is not tested here.
         oFighter.Damage()
         If (oFighter.IsBroken = True) Then 'もし機体の残量がなくなったら爆破して機体消滅
-            Sound_PlaySE(11)
+            Sound_PlaySE(SE_BOMB)
             VanishCreateSelf()
             ' Clearing oFighter makes FighterExists false, so later move, draw and hit checks skip
             ' the destroyed fighter.
             oFighter = Nothing
         Else
-            Sound_PlaySE(13)
+            Sound_PlaySE(SE_DAMAGE)
         End If
     End Sub
     Public Function FighterExists() As Boolean

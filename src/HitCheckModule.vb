@@ -15,12 +15,11 @@ Module HitCheckModule
         Dim i As Integer
         Dim bIsHit As Boolean
 
-        ' The loops cover shot slots 0 to 99 and enemy slots 0 to 499.
-        For i = 0 To 99 'すべてのショットを確認
+        For i = 0 To SHOTS_MAX - 1 'すべてのショットを確認
             If ShotExists(i) = True Then
                 Dim j As Integer
                 bIsHit = False
-                For j = 0 To 499 'すべての敵を確認
+                For j = 0 To ENEMIES_MAX - 1 'すべての敵を確認
                     If EnemyExists(j) = True Then
                         bIsHit = IsHit(oShot(i), oEnemy(j)) '当たり判定
                         If bIsHit = True Then 'もし当たっていたら
@@ -41,7 +40,7 @@ Module HitCheckModule
         Dim i As Integer
         Dim bIsHit As Boolean
 
-        For i = 0 To 499 '弾
+        For i = 0 To BALLETS_MAX - 1 '弾
             If BalletExists(i) = True Then
                 ' This is rechecked on each pass because FighterDamage can clear oFighter.
                 If FighterExists() Then    '自機と弾の当たり判定
@@ -63,7 +62,7 @@ Module HitCheckModule
 
         ' There is no Exit For here, so several overlapping enemies can each damage the fighter in
         ' one call until it is destroyed.
-        For i = 0 To 499 '自機と敵
+        For i = 0 To ENEMIES_MAX - 1 '自機と敵
             If EnemyExists(i) = True Then
                 If FighterExists = True Then
                     bIsHit = IsHit(oFighter, oEnemy(i))

@@ -69,7 +69,7 @@ Module MainModule
             ScreenFlip()
             oFPS.Wait()
 
-        Loop Until CheckQuit() = 1
+        Loop Until CheckQuit() = DX.TRUE
 
         DxLib_End()
         End
@@ -232,7 +232,7 @@ Module MainModule
 
     Public Function CheckQuit() As Integer
         ' Or evaluates both sides, so ProcessMessage runs every frame even when Escape is held.
-        If ProcessMessage() = -1 Or CheckHitKey(KEY_INPUT_ESCAPE) = 1 Then
+        If ProcessMessage() = -1 Or CheckHitKey(KEY_INPUT_ESCAPE) = DX.TRUE Then
             Return DX.TRUE
         End If
         Return DX.FALSE
@@ -273,8 +273,8 @@ Module MainModule
         ' 100.
         sx = vStageX Mod BG_WIDTH
         '背景画像表示
-        mDrawGraph(sx + 0 - 1920, SCREEN_Y, hndBack(vStage), DFALSE)
-        mDrawGraph(sx + 0, SCREEN_Y, hndBack(vStage), DFALSE)
+        mDrawGraph(sx - BG_WIDTH, SCREEN_Y, hndBack(vStage), DFALSE)
+        mDrawGraph(sx, SCREEN_Y, hndBack(vStage), DFALSE)
 
         vStageX -= 1
         ' Scrolls one pixel per frame, so one full cycle takes 1920 frames.

@@ -39,9 +39,6 @@ Partial Module ValiableAndConstModule
     Public Const ENEMYENTRYENDTIME = 6900
     Public Const ENEMYBOSSENTRYTIME = 7200
 
-    ''' <summary>
-    ''' Matches the 1920 literal in background_Draw.
-    ''' </summary>
     Public Const BG_WIDTH = 1920
 
     Public Const HPMAX = 5
