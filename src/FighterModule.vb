@@ -10,10 +10,7 @@ Module FighterModule
     End Function
 
     Public Sub FighterCreate()
-        Dim p As Fighter
-        p = New Fighter()
-        oFighter = p
-        p = Nothing
+        oFighter = New Fighter()
     End Sub
     Public Sub FighterMain()
         FighterMove()

@@ -106,9 +106,7 @@ Module MainModule
     End Sub
 
     Public Sub Title()
-        Dim hhTitle As Integer
-        hhTitle = TitleGameOverModule.GetTitleHnd()
-        mDrawGraph(0, SCREEN_Y, hhTitle, DFALSE)
+        mDrawGraph(0, SCREEN_Y, TitleGameOverModule.GetTitleHnd(), DFALSE)
 
         InfoModule.DrawScore()
 
@@ -207,9 +205,7 @@ Module MainModule
     End Sub
 
     Public Sub AllClear()
-        Dim hhClear As Integer
-        hhClear = TitleGameOverModule.GetAllClearHnd()
-        mDrawGraph(0, SCREEN_Y, hhClear, DFALSE)
+        mDrawGraph(0, SCREEN_Y, TitleGameOverModule.GetAllClearHnd(), DFALSE)
         vSceneCnt -= 1
         If vSceneCnt <= 0 Then
             ' Play goes on from stage 1, keeping the score and the raised vDiff.
@@ -220,9 +216,7 @@ Module MainModule
     End Sub
 
     Public Sub GameOver()
-        Dim hhGameover As Integer
-        hhGameover = TitleGameOverModule.GetGameOverHnd()
-        mDrawGraph(0, SCREEN_Y, hhGameover, DFALSE)
+        mDrawGraph(0, SCREEN_Y, TitleGameOverModule.GetGameOverHnd(), DFALSE)
         vSceneCnt -= 1
         If vSceneCnt <= 0 Then
             SoundModule.Sound_StopBGM(BGM_GAMEOVER)
@@ -248,8 +242,7 @@ Module MainModule
         vFade = 255
     End Sub
     Public Sub Fade(pFade As Integer)
-        Dim c = pFade
-        SetDrawBright(c, c, c)
+        SetDrawBright(pFade, pFade, pFade)
     End Sub
 
     ''' <summary>

@@ -82,7 +82,6 @@ Module PoperModule
         Dim ix As Double
         Dim iy As Double
 
-        Dim iPoi As Integer
         Dim iKind As Integer
         Dim iMove As Integer
 
