@@ -4,9 +4,9 @@ Module InfoModule
     'インフォメーション処理
     Public Sub DrawScore()
         Dim iColor As UInt32
-        Dim iColOnpu As UInt32
+        Dim iColValue As UInt32
         iColor = mGetColor(255, 0, 0)
-        iColOnpu = mGetColor(255, 255, 255)
+        iColValue = mGetColor(255, 255, 255)
 
         Dim iX As Integer
         Dim iY As Integer
@@ -21,7 +21,7 @@ Module InfoModule
         Dim sStr As String
         ' This pads to eight digits, so 1234 becomes 00001234; larger scores are not cut.
         sStr = Format(vScore, "00000000")
-        mDrawString(iX + iWid, iY, sStr, iColOnpu)
+        mDrawString(iX + iWid, iY, sStr, iColValue)
         iLen = mGetStringLength("00000000")
         iWid = mGetStringWidth("00000000", iLen)
 
@@ -33,14 +33,14 @@ Module InfoModule
         iWid = mGetStringWidth("HI-SCORE:", iLen)
         mDrawString(iX2 - iWid, iY, "HI-SCORE:", iColor)
         sStr = Format(vHiScore, "00000000")
-        mDrawString(iX2, iY, sStr, iColOnpu)
+        mDrawString(iX2, iY, sStr, iColValue)
     End Sub
     Public Sub DrawHP()
         Dim iHp As Integer
         Dim iColor As UInt32
-        Dim iColOnpu As UInt32
+        Dim iColValue As UInt32
         iColor = mGetColor(255, 0, 0)
-        iColOnpu = mGetColor(255, 255, 255)
+        iColValue = mGetColor(255, 255, 255)
 
 
         If FighterExists() = True Then
@@ -64,6 +64,6 @@ Module InfoModule
         ' This draws one '>' per HP point, so HP 3 draws >>>; iHp must not be negative.
         sStr = New String(">"c, iHp)
 
-        mDrawString(iX + iWid, iY, sStr, iColOnpu)
+        mDrawString(iX + iWid, iY, sStr, iColValue)
     End Sub
 End Module
