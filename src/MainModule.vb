@@ -36,7 +36,8 @@ Module MainModule
             ReadStick()
             ' Every scene redraws everything each frame.
             ClearDrawScreen()
-            ' FUNC_INIT, FUNC_GAMEINIT and FUNC_PLAYINIT each last one frame and then hand on to the next scene.
+            ' FUNC_INIT, FUNC_GAMEINIT and FUNC_PLAYINIT each last one frame and then hand on to the
+            ' next scene.
             Select Case Func
                 Case FUNC_INIT
                     ImageLoad()
